@@ -230,6 +230,8 @@ Public Class Form1
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        ' Mono brings an iconified window back only once it is on the taskbar again.
+        Me.ShowInTaskbar = True
         Me.WindowState = FormWindowState.Normal
 
     End Sub
@@ -251,6 +253,7 @@ Public Class Form1
     Private Sub TrayIcon_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayIcon.DoubleClick
         ' Show comes first because the window may have been hidden and not only minimized.
         Me.Show()
+        Me.ShowInTaskbar = True
         Me.WindowState = FormWindowState.Normal
 
     End Sub

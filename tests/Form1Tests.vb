@@ -127,6 +127,7 @@ Public Class Form1Tests
             Sub() GetType(NotifyIcon).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.TrayIcon, {EventArgs.Empty})}
         For i = 0 To 1
             form = Started()
+            Pump()
             minimizes(i)()
             Pump()
             Assert.False(form.ShowInTaskbar)

@@ -1,5 +1,8 @@
+Imports System.Globalization
 Imports System.IO
+Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Text
 Imports System.Xml
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -139,6 +142,40 @@ Public Class Form1Tests
             Assert.True(form.ShowInTaskbar)
             Close(form)
         Next
+    End Sub
+
+    ' A connection to the stand-in's web server that has had the answer to one request.
+    Private Function Connect(ByVal port As Integer, ByVal header As String) As TcpClient
+        Dim client As New TcpClient("127.0.0.1", port)
+        Dim request = Encoding.ASCII.GetBytes("GET / HTTP/1.1" & vbCrLf & "Host: localhost" & vbCrLf & header & vbCrLf)
+        client.GetStream().Write(request, 0, request.Length)
+        Dim answer(255) As Byte
+        Assert.StartsWith("HTTP/1.1 200", Encoding.ASCII.GetString(answer, 0, client.GetStream().Read(answer, 0, answer.Length)))
+        Return client
+    End Function
+
+    <Fact>
+    Public Sub RefreshShowsWhatTheStandInCounted()
+        Dim port = IISStandIn.IISStandIn.Start(0)
+        Dim clients = {Connect(port, "Authorization: Basic dTpw" & vbCrLf), Connect(port, ""), Connect(port, "")}
+        Dim form = Started()
+        form.btn_refresh.PerformClick()
+        Assert.Equal({"3", "3", "2"}, {form.txt_maxconnect.Text, form.txt_iisconnections.Text, form.txt_iisanonusers.Text})
+
+        Dim available = CLng(File.ReadAllLines("/proc/meminfo").First(Function(line) line.StartsWith("MemAvailable:")).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1)) \ 1024
+        Assert.InRange(CLng(form.txt_availmemory.Text), available - 100, available + 100)
+        Dim uptime = TimeSpan.FromSeconds(Double.Parse(File.ReadAllText("/proc/uptime").Split(" "c)(0), CultureInfo.InvariantCulture))
+        Assert.Equal("System Uptime : " & uptime.Days & " Days, " & uptime.Hours & " Hours", form.lbl_serveruptime.Text)
+
+        clients(1).Close()
+        clients(2).Close()
+        Dim waited = Stopwatch.StartNew()
+        Do
+            form.btn_refresh.PerformClick()
+        Loop Until form.txt_iisconnections.Text = "1" OrElse waited.ElapsedMilliseconds > 5000
+        Assert.Equal({"3", "1", "0"}, {form.txt_maxconnect.Text, form.txt_iisconnections.Text, form.txt_iisanonusers.Text})
+        clients(0).Close()
+        Close(form)
     End Sub
 
 End Class

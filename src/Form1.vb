@@ -32,8 +32,9 @@ Public Class Form1
     ''' </summary>
     Public Sub WriteXml(ByVal pFileName As String)
 
+        Dim writer As XmlTextWriter = Nothing
         Try
-            Dim writer As New XmlTextWriter(pFileName & ".xml", New System.Text.UTF8Encoding())
+            writer = New XmlTextWriter(pFileName & ".xml", New System.Text.UTF8Encoding())
 
             writer.Formatting = Formatting.Indented
             writer.Indentation = 4
@@ -82,13 +83,15 @@ Public Class Form1
             MsgBox(pException.Message, MsgBoxStyle.Exclamation, pFileName)
         Catch pException As System.Xml.XmlException
             MsgBox(pException.Message & " (line " & pException.LineNumber & ")", MsgBoxStyle.Exclamation, pFileName & ".xml")
+        Finally
+            If writer IsNot Nothing Then writer.Close()
         End Try
 
 
     End Sub
 
     ''' <summary>
-    ''' The return type is Object: the counter value, or the exception itself if the read fails.
+    ''' The return type is Object: the counter value, or the exception's message if the read fails.
     ''' </summary>
     Public Function perfmon(ByVal category As String, ByVal counter As String)
 
@@ -106,7 +109,9 @@ Public Class Form1
             ' uptime.
             Return PerfCounter.RawValue
         Catch ex As Exception
-            Return ex
+            Return ex.Message
+        Finally
+            PerfCounter.Dispose()
         End Try
     End Function
     Public Sub iisreport()
@@ -118,18 +123,23 @@ Public Class Form1
 
 
             Dim cpCounter As PerformanceCounter
-            cpCounter = New PerformanceCounter("System", "System Up Time")
-            ' The first NextValue only primes this counter and its result is dropped. The second
-            ' read gives seconds since boot, e.g. 200000 s shows as 2 Days, 7 Hours because
-            ' minutes are cut off.
-            cpCounter.NextValue()
-            Dim uptime As TimeSpan = TimeSpan.FromSeconds(cpCounter.NextValue)
-            lbl_serveruptime.Text = "System Uptime : " & uptime.Days & " Days, " & uptime.Hours & " Hours"
+            Try
+                cpCounter = New PerformanceCounter("System", "System Up Time")
+                ' The first NextValue only primes this counter and its result is dropped. The second
+                ' read gives seconds since boot, e.g. 200000 s shows as 2 Days, 7 Hours because
+                ' minutes are cut off.
+                cpCounter.NextValue()
+                Dim uptime As TimeSpan = TimeSpan.FromSeconds(cpCounter.NextValue)
+                cpCounter.Dispose()
+                lbl_serveruptime.Text = "System Uptime : " & uptime.Days & " Days, " & uptime.Hours & " Hours"
+            Catch ex As Exception
+                lbl_serveruptime.Text = "System Uptime : " & ex.Message
+            End Try
             lbl_servername.Text = "Server : " & System.Environment.MachineName
             lbl_today.Text = "Today : " & Now
-            ' NotifyIcon.Text in .NET Framework throws above 63 characters. The fixed text here
-            ' takes 47, which leaves 16 for both counts together.
-            TrayIcon.Text = "IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text
+            ' NotifyIcon.Text throws above 63 characters. The fixed text here takes 47, which leaves
+            ' 16 for both counts together; a failed read's message is longer, so the text is cut.
+            TrayIcon.Text = Strings.Left("IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text, 63)
             Try
                 lbl_user.Text = "Username : " & System.Environment.UserName
             Catch ex As Exception
@@ -224,7 +234,7 @@ Public Class Form1
         If Me.WindowState = FormWindowState.Minimized Then
             Me.ShowInTaskbar = False
             TrayIcon.Visible = True
-            TrayIcon.Text = "IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text
+            TrayIcon.Text = Strings.Left("IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text, 63)
         End If
 
     End Sub
@@ -246,7 +256,7 @@ Public Class Form1
         Me.WindowState = FormWindowState.Minimized
         Me.ShowInTaskbar = False
         TrayIcon.Visible = True
-        TrayIcon.Text = "IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text
+        TrayIcon.Text = Strings.Left("IIS REPORTER" & Chr(10) & "Connections : " & txt_iisconnections.Text & Chr(10) & "Anon Connections : " & txt_iisanonusers.Text, 63)
 
     End Sub
 
@@ -283,6 +293,7 @@ Public Class Form1
     End Sub
 
     Private Sub Menu_exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_exit.Click
+        TrayIcon.Visible = False
         End
     End Sub
 

@@ -171,7 +171,7 @@ Public Class Form1
     End Sub
 
     Private Sub form1_resize(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Me.WindowState = 1 Then
+        If Me.WindowState = FormWindowState.Minimized Then
             Me.Hide()
         End If
 

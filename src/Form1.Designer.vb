@@ -33,8 +33,8 @@ Partial Class Form1
     Friend WithEvents txt_availmemory As System.Windows.Forms.TextBox
     Friend WithEvents TrayIcon As System.Windows.Forms.NotifyIcon
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents Menu_tray_open As System.Windows.Forms.MenuItem
+    Friend WithEvents Menu_tray_exit As System.Windows.Forms.MenuItem
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents lbl_iisanonusers As System.Windows.Forms.Label
     Friend WithEvents lbl_iisconnections As System.Windows.Forms.Label
@@ -43,7 +43,7 @@ Partial Class Form1
     Friend WithEvents Menu_exit As System.Windows.Forms.MenuItem
     Friend WithEvents Menu_help As System.Windows.Forms.MenuItem
     Friend WithEvents Menu_about As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents Menu_options As System.Windows.Forms.MenuItem
     Friend WithEvents Menu_refresh As System.Windows.Forms.MenuItem
     Friend WithEvents Menu_xml_write As System.Windows.Forms.MenuItem
     Friend WithEvents Menu_xml_on As System.Windows.Forms.MenuItem
@@ -61,7 +61,7 @@ Partial Class Form1
         Me.Menu_exit = New System.Windows.Forms.MenuItem
         Me.Menu_help = New System.Windows.Forms.MenuItem
         Me.Menu_about = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.Menu_options = New System.Windows.Forms.MenuItem
         Me.Menu_refresh = New System.Windows.Forms.MenuItem
         Me.Menu_xml_write = New System.Windows.Forms.MenuItem
         Me.Menu_xml_on = New System.Windows.Forms.MenuItem
@@ -87,8 +87,8 @@ Partial Class Form1
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.TrayIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.Menu_tray_open = New System.Windows.Forms.MenuItem
+        Me.Menu_tray_exit = New System.Windows.Forms.MenuItem
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.GroupBox1.SuspendLayout()
         Me.pnl_help.SuspendLayout()
@@ -96,7 +96,7 @@ Partial Class Form1
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_file, Me.Menu_help, Me.MenuItem4})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_file, Me.Menu_help, Me.Menu_options})
         '
         'Menu_file
         '
@@ -128,11 +128,11 @@ Partial Class Form1
         Me.Menu_about.Shortcut = System.Windows.Forms.Shortcut.CtrlA
         Me.Menu_about.Text = "About"
         '
-        'MenuItem4
+        'Menu_options
         '
-        Me.MenuItem4.Index = 2
-        Me.MenuItem4.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_refresh, Me.Menu_xml_write})
-        Me.MenuItem4.Text = "Options"
+        Me.Menu_options.Index = 2
+        Me.Menu_options.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_refresh, Me.Menu_xml_write})
+        Me.Menu_options.Text = "Options"
         '
         'Menu_refresh
         '
@@ -324,17 +324,17 @@ Partial Class Form1
         '
         'ContextMenu1
         '
-        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.MenuItem6})
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Menu_tray_open, Me.Menu_tray_exit})
         '
-        'MenuItem2
+        'Menu_tray_open
         '
-        Me.MenuItem2.Index = 0
-        Me.MenuItem2.Text = "Open"
+        Me.Menu_tray_open.Index = 0
+        Me.Menu_tray_open.Text = "Open"
         '
-        'MenuItem6
+        'Menu_tray_exit
         '
-        Me.MenuItem6.Index = 1
-        Me.MenuItem6.Text = "Exit"
+        Me.Menu_tray_exit.Index = 1
+        Me.Menu_tray_exit.Text = "Exit"
         '
         'Form1
         '

@@ -239,14 +239,14 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub Menu_tray_open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_tray_open.Click
         ' Mono brings an iconified window back only once it is on the taskbar again.
         Me.ShowInTaskbar = True
         Me.WindowState = FormWindowState.Normal
 
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub Menu_tray_exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_tray_exit.Click
         TrayIcon.Visible = False
         End
     End Sub

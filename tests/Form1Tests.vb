@@ -126,7 +126,7 @@ Public Class Form1Tests
             Sub() form.Menu_minimize.PerformClick(),
             Sub() form.WindowState = FormWindowState.Minimized}
         Dim opens As Action() = {
-            Sub() form.MenuItem2.PerformClick(),
+            Sub() form.Menu_tray_open.PerformClick(),
             Sub() GetType(NotifyIcon).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.TrayIcon, {EventArgs.Empty})}
         For i = 0 To 1
             form = Started()

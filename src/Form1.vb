@@ -122,9 +122,8 @@ Public Class Form1
             txt_availmemory.Text = perfmon("Memory", "Available MBytes")
 
 
-            Dim cpCounter As PerformanceCounter
             Try
-                cpCounter = New PerformanceCounter("System", "System Up Time")
+                Dim cpCounter As New PerformanceCounter("System", "System Up Time")
                 ' The first NextValue only primes this counter and its result is dropped. The second
                 ' read gives seconds since boot, e.g. 200000 s shows as 2 Days, 7 Hours because
                 ' minutes are cut off.
